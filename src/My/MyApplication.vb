@@ -1,0 +1,42 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Security
+Imports System.Security.Permissions
+
+Namespace My
+
+    Partial Class MyApplication
+
+
+        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles MyBase.Startup
+
+            ' This is registered at startup so that Ionic.Zip can be resolved from the embedded
+            ' resource before UnZip first needs it.
+            AddHandler AppDomain.CurrentDomain.AssemblyResolve , AddressOf CurrentDomain_AssemblyResolve
+
+        End Sub
+
+        Private Function CurrentDomain_AssemblyResolve(ByVal sender As Object, _
+           ByVal e As System.ResolveEventArgs) As System.Reflection.Assembly
+            ' When handling AssemblyResolve event, you can use the stream method.
+
+            Dim myAssembly As Assembly
+            Dim buff() As Byte
+
+            ' The embedded Ionic.Zip is returned for every failed resolve, whatever assembly name
+            ' was requested.
+            Dim s As Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream("InstallerCS.Ionic.Zip.dll")
+
+            ReDim buff(s.Length)
+
+
+            s.Read(buff, 0, s.Length)
+
+            myAssembly = Assembly.Load(buff)
+
+
+            Return myAssembly
+
+        End Function
+    End Class
+End Namespace
