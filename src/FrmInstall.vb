@@ -27,6 +27,8 @@ Public Class FrmInstall
                 Return ""
             Catch ex As Exception
                 Return "The host '" + TxtServerHost.Text + "' is not an FODM server"
+            Finally
+                client.Dispose()
             End Try
         Else
             Return "The server host is mandatory"
@@ -60,6 +62,7 @@ Public Class FrmInstall
                 End If
             End If
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub BtnBrowseInstallFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBrowseInstallFolder.Click
@@ -76,6 +79,7 @@ Public Class FrmInstall
                 installFolderValid = True
             End If
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub BtnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnExit.Click
@@ -106,7 +110,7 @@ Public Class FrmInstall
         result = checkServerHost()
         If result <> "" Then
             'fini
-            MsgBox(TxtServerHost.Text + " is not a valid FODM server", MsgBoxStyle.OkOnly, "FODM CS Client Installer")
+            MsgBox(result, MsgBoxStyle.OkOnly, "FODM CS Client Installer")
             Return
         End If
 
@@ -124,6 +128,14 @@ Public Class FrmInstall
             MsgBox(result, MsgBoxStyle.OkOnly, "FODM CS Client Installer")
             BtnBrowseJDK.Focus()
             Return
+        End If
+        ' A path typed by hand is only checked here, so the architecture follows this check too.
+        arch = result.Substring(0, 3)
+        version = result.Substring(4)
+        If arch = "x86" Then
+            radio32.Checked = True
+        Else
+            radio64.Checked = True
         End If
 
         Dim s As String = "Are you sure you want to install FODM with the following options:" + vbCr + vbCr
@@ -144,7 +156,7 @@ Public Class FrmInstall
 
         ' start unzip, check progress bar.
         Dim f As New Progress
-        f.setParams(TxtJDK.Text, TxtInstallFolder.Text, TxtServerHost.Text, radio32.Checked, fodmVersion, icaoCode)
+        f.setParams(TxtJDK.Text.Trim, TxtInstallFolder.Text, TxtServerHost.Text.Trim, radio32.Checked, fodmVersion, icaoCode)
         ' ShowDialog blocks until the progress window closes.
         f.ShowDialog(Me)
 

@@ -67,8 +67,10 @@ Module Installer
         err = ""
 
         If (redirect) Then
+            ' Standard error is read alongside, so a child that fills it does not block.
+            Dim errRead As Tasks.Task(Of String) = rc.StandardError.ReadToEndAsync()
             out = rc.StandardOutput.ReadToEnd()
-            err = rc.StandardError.ReadToEnd()
+            err = errRead.Result
         End If
 
         rc.WaitForExit()
@@ -99,6 +101,8 @@ Module Installer
 
         ' The java launcher prints its -version banner to standard error, not standard output.
         Dim errorReadAll As String = p.StandardError.ReadToEnd()
+        p.WaitForExit()
+        p.Close()
 
         Dim version As String = extractVersion(errorReadAll)
         Dim arch As String = extractArch(errorReadAll)
@@ -119,11 +123,11 @@ Module Installer
 
     Private Function extractVersion(ByVal output As String) As String
 
-        Dim substr As String = "java version """
+        Dim substr As String = "version """
         Dim stopstr As String = """"
 
         ' This takes the text between the quotes that follow the prefix: 'java version "1.6.0_45"'
-        ' gives 1.6.0_45.
+        ' gives 1.6.0_45, and 'openjdk version "17.0.2"' gives 17.0.2.
         Dim version As String = output.Substring(output.IndexOf(substr) + substr.Length)
         version = version.Substring(0, version.IndexOf(stopstr))
         Return version
@@ -185,8 +189,8 @@ Module Installer
 
     Public Sub createShortcut(ByVal targetPath As String, ByVal linkName As String)
 
-        If (File.Exists(My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & linkName)) Then
-            File.Delete(My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & linkName)
+        If (File.Exists(My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & linkName & ".lnk")) Then
+            File.Delete(My.Computer.FileSystem.SpecialDirectories.Desktop & "\" & linkName & ".lnk")
         End If
 
         Dim link As Object

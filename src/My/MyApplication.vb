@@ -16,24 +16,31 @@ Namespace My
 
         End Sub
 
+        ' The embedded zip library, loaded once.
+        Private myAssembly As Assembly
+
         Private Function CurrentDomain_AssemblyResolve(ByVal sender As Object, _
            ByVal e As System.ResolveEventArgs) As System.Reflection.Assembly
             ' When handling AssemblyResolve event, you can use the stream method.
 
-            Dim myAssembly As Assembly
             Dim buff() As Byte
 
-            ' The embedded Ionic.Zip is returned for every failed resolve, whatever assembly name
-            ' was requested.
-            Dim s As Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream("InstallerCS.Ionic.Zip.dll")
+            If myAssembly Is Nothing Then
+                Dim s As Stream = Assembly.GetExecutingAssembly.GetManifestResourceStream("InstallerCS.Ionic.Zip.dll")
 
-            ReDim buff(s.Length)
+                ReDim buff(s.Length)
 
 
-            s.Read(buff, 0, s.Length)
+                s.Read(buff, 0, s.Length)
+                s.Close()
 
-            myAssembly = Assembly.Load(buff)
+                myAssembly = Assembly.Load(buff)
+            End If
 
+            ' Only a resolve for the zip library's own name gets it; any other stays failed.
+            If New AssemblyName(e.Name).Name <> myAssembly.GetName().Name Then
+                Return Nothing
+            End If
 
             Return myAssembly
 

@@ -41,6 +41,23 @@ Public Class FormTests
         Assert.True(f.IsDisposed)
     End Sub
 
+    ''' <summary>Answers the message boxes that open on this thread in turn, and keeps their captions.</summary>
+    Friend Shared Function AnswerMessageBoxes(ByVal captions As List(Of String), ByVal ParamArray replies() As DialogResult) As Timer
+        Dim answerer As New Timer With {.Interval = 100}
+        AddHandler answerer.Tick,
+            Sub()
+                For Each box As Form In Application.OpenForms
+                    If box.GetType().Name = "MessageBoxForm" AndAlso box.DialogResult = DialogResult.None Then
+                        captions.Add(box.Text)
+                        box.DialogResult = replies(captions.Count - 1)
+                        Exit For
+                    End If
+                Next
+            End Sub
+        answerer.Start()
+        Return answerer
+    End Function
+
     <Fact>
     Public Sub InstallRunLeavesTheClientConfigured()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
@@ -55,19 +72,30 @@ Public Class FormTests
                 waited += 1
             Loop
             Dim folder As String = Path.Combine(InstallerTests.NewFolder(), "FODM")
-            Dim f As New Progress
-            f.setParams(javaHome, folder, "127.0.0.1:" & port, False, "10.3.4-test", "RSO")
-            f.ShowDialog()
+            ' The registry's runtime is 64-bit; a 32-bit one is typed by hand, and both fields end
+            ' in a space, as a pasted value may.
+            Dim java32 As String = InstallerTests.StubJava("1.6.0_31", "32")
+            Dim f As New FrmInstall
+            f.Show()
+            f.TxtServerHost.Text = "127.0.0.1:" & port & " "
+            f.TxtJDK.Text = java32 & " "
+            f.TxtInstallFolder.Text = folder
+            Dim captions As New List(Of String)
+            Dim answerer As Timer = AnswerMessageBoxes(captions, DialogResult.Yes, DialogResult.OK)
+            f.BtnInstall.PerformClick()
+            answerer.Dispose()
 
-            Assert.Equal("Stand-in FODM client, 64-bit", File.ReadAllText(Path.Combine(folder, "FODM.exe")).Trim())
+            Assert.Equal({"Confirm", "Installation Finished"}, captions)
+            Assert.True(f.IsDisposed)
+            Assert.Equal("Stand-in FODM client, 32-bit", File.ReadAllText(Path.Combine(folder, "FODM.exe")).Trim())
             Assert.True(File.Exists(Path.Combine(folder, "Uninstaller.exe")))
             Assert.False(File.Exists(Path.Combine(folder, "FODM.zip")))
             Dim ini As String = File.ReadAllText(Path.Combine(folder, "FODM.ini"))
-            Assert.Contains("Path=" & javaHome & "\bin\javaw.exe", ini)
+            Assert.Contains("Path=" & java32 & "\bin\javaw.exe", ini)
             Assert.Contains("Host=127.0.0.1" & vbLf, ini)
             Assert.Contains("Port=" & port & vbLf, ini)
             Assert.Contains("ICAO=RSO", ini)
-            Dim link As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, "FODM 10.3.4-test.lnk")
+            Dim link As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, "FODM 10.3.4.lnk")
             Assert.True(File.Exists(link))
             File.Delete(link)
         Finally

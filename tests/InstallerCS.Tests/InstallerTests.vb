@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Reflection
 Imports Xunit
 Imports InstallerCS
 
@@ -47,6 +48,9 @@ Public Class InstallerTests
     Public Sub CheckJDKPathReadsArchitectureAndVersion()
         Assert.Equal("x64-1.6.0_45", Installer.checkJDKPath(StubJava("1.6.0_45", "64")))
         Assert.Equal("x86-1.6.0_31", Installer.checkJDKPath(StubJava("1.6.0_31", "32")))
+        Dim openJdk As String = StubJava("17.0.2", "64")
+        File.AppendAllText(Path.Combine(openJdk, "bin", "java.cfg"), "name=openjdk" & vbLf)
+        Assert.Equal("x64-17.0.2", Installer.checkJDKPath(openJdk))
         Assert.Equal("The selected folder is not a valid JDK / JRE", Installer.checkJDKPath(NewFolder()))
         Assert.Equal("The Java path is mandatory", Installer.checkJDKPath(" "))
     End Sub
@@ -94,6 +98,13 @@ Public Class InstallerTests
         Dim made As String = Path.Combine(NewFolder(), "made.txt")
         Installer.runCommand("touch", """" & made & """")
         Assert.True(File.Exists(made))
+        ' With redirect, a child that writes more to standard error than a pipe holds still ends,
+        ' and both of its outputs are shown.
+        Dim captions As New List(Of String)
+        Dim answerer As Timer = FormTests.AnswerMessageBoxes(captions, DialogResult.OK, DialogResult.OK)
+        Installer.runCommand("sh", "-c ""head -c 100000 /dev/zero >&2; echo done""", True)
+        answerer.Dispose()
+        Assert.Equal(2, captions.Count)
     End Sub
 
     <Fact>
@@ -107,6 +118,15 @@ Public Class InstallerTests
         Dim target As String = Path.Combine(folder, "out")
         Installer.UnZip(archive, target)
         Assert.Equal("inside", File.ReadAllText(Path.Combine(target, "sub", "b.txt")))
+        ' The startup handler serves the zip library from its resource for its own name only,
+        ' one copy for all.
+        Dim app As New InstallerCS.My.MyApplication
+        Dim resolve As MethodInfo = app.GetType().GetMethod("CurrentDomain_AssemblyResolve", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim zipName As String = GetType(Ionic.Zip.ZipFile).Assembly.FullName
+        Dim served As Assembly = resolve.Invoke(app, {Nothing, New ResolveEventArgs(zipName)})
+        Assert.Equal(zipName, served.FullName)
+        Assert.Same(served, resolve.Invoke(app, {Nothing, New ResolveEventArgs(zipName)}))
+        Assert.Null(resolve.Invoke(app, {Nothing, New ResolveEventArgs("InstallerCS.resources, Culture=fr")}))
     End Sub
 
 End Class
