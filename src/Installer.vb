@@ -35,9 +35,9 @@ Module Installer
     ''' </summary>
     Public Function checkJDKPath(ByVal javaPath) As String
         If javaPath.Trim <> "" Then
-            Dim javaPath2 As String = javaPath.Trim & "\bin\java.exe"
+            Dim javaExePath As String = javaPath.Trim & "\bin\java.exe"
 
-            If File.Exists(javaPath2) Then
+            If File.Exists(javaExePath) Then
                 Return checkJDKVersionAndArch(javaPath.Trim)
             End If
             Return "The selected folder is not a valid JDK / JRE"
