@@ -51,29 +51,29 @@ Module Installer
         Dim out As String
         Dim err As String
 
-        Dim p As New ProcessStartInfo
-        p.FileName = ExecutablePath
-        p.Arguments = Params
-        p.WindowStyle = ProcessWindowStyle.Hidden
+        Dim pstart As New ProcessStartInfo
+        pstart.FileName = ExecutablePath
+        pstart.Arguments = Params
+        pstart.WindowStyle = ProcessWindowStyle.Hidden
         If (redirect) Then
-            p.UseShellExecute = False
-            p.RedirectStandardError = True
-            p.RedirectStandardOutput = True
+            pstart.UseShellExecute = False
+            pstart.RedirectStandardError = True
+            pstart.RedirectStandardOutput = True
         End If
 
-        Dim rc as Process = Process.Start(p)
+        Dim p As Process = Process.Start(pstart)
 
         out = ""
         err = ""
 
         If (redirect) Then
             ' Standard error is read alongside, so a child that fills it does not block.
-            Dim errRead As Tasks.Task(Of String) = rc.StandardError.ReadToEndAsync()
-            out = rc.StandardOutput.ReadToEnd()
+            Dim errRead As Tasks.Task(Of String) = p.StandardError.ReadToEndAsync()
+            out = p.StandardOutput.ReadToEnd()
             err = errRead.Result
         End If
 
-        rc.WaitForExit()
+        p.WaitForExit()
 
         If redirect Then
 
