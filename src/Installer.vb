@@ -235,8 +235,8 @@ Module Installer
         Dim Message As Byte()
         Dim HashValue As Byte()
 
-        Dim encording As New UTF8Encoding
-        Message = encording.GetBytes(texte)
+        Dim encoding As New UTF8Encoding
+        Message = encoding.GetBytes(texte)
 
         Dim SHhash As New SHA256Managed
         HashValue = SHhash.ComputeHash(Message)
